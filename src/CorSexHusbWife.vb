@@ -66,7 +66,7 @@ Public Class CorSexHusbWife
     ' +++++    Ablauf- u. Lizenz-Information  +++++
     Base.GetProjectDirs(ProjectAppDir, ProjectLngDir)
     ' Drops the exe name, keeping the program folder.
-    sAppDir = sAppDir.Substring(0, sAppDir.LastIndexOf("\"))
+    sAppDir = Path.GetDirectoryName(sAppDir)
 
     ' +++++    check parameters  +++++
     For Each sFlNa As String In Base.GetCommandLineArgs
