@@ -3,4 +3,9 @@
 set -e
 cd "$(dirname "$0")"
 dotnet build src/CorSexHusbWife.vbproj -nologo -v q >/dev/null
-MONO_IOMAP=all exec mono src/bin/Debug/net48/CorSexHusbWife.exe "$@"
+OUT=src/bin/Debug/net48
+# Stand-ins for the programs the buttons hand files to (see README).
+ln -sf "$PWD/stubs/notepad.exe" "$OUT/GedShow.exe"
+mkdir -p /WinMerge && ln -sf "$PWD/stubs/WinMergeU.exe" /WinMerge/WinMergeU.exe || true
+export PATH="$PWD/stubs:$PATH"
+MONO_IOMAP=all exec mono "$OUT/CorSexHusbWife.exe" "$@"

@@ -369,7 +369,7 @@ Public Class CorSexHusbWife
     End Try
     If sGedFiNaO.Length > 0 AndAlso File.Exists(sGedFiNaO) Then
       ReadGedData()
-      WriteTss(lMs(1))
+      If boGedOk Then WriteTss(lMs(1))
     Else
       WriteTss(lMs(0))
     End If
@@ -618,13 +618,17 @@ Public Class CorSexHusbWife
         End If
         sTxt = oFiR.ReadLine
       End While
-      WriteTss(lMs(18) + lMs(20) + iCntGed.ToString("#,##0") + " (=> " + iCntGedO.ToString("#,##0") + ")") : prbMain.Value = iCntGed : Application.DoEvents()
+      If boGedOk Then WriteTss(lMs(18) + lMs(20) + iCntGed.ToString("#,##0") + " (=> " + iCntGedO.ToString("#,##0") + ")") : prbMain.Value = iCntGed : Application.DoEvents()
       ' After the loop the buffer holds the last record, normally the single TRLR line. It goes to
       ' aOthr, which is written last.
       If aBuff.Count = 1 Then aOthr.Add(aBuff(0))
       oFiR.Close()
     End If
-    If Not boGedOk Then If File.Exists(sGedFiNaN) Then File.Delete(sGedFiNaN)
+    If Not boGedOk Then
+      If File.Exists(sGedFiNaN) Then File.Delete(sGedFiNaN)
+      Try : oFiLog.Close() : Catch ex As Exception : End Try
+      prbMain.Visible = False : Exit Sub
+    End If
     oFiLog.WriteLine(Now & lMs(23))
     oFiLog.WriteLine(iCntGedO.ToString("#,##0") + lMs(29))
     '--- daten aufbereiten --------------------
@@ -697,7 +701,7 @@ Public Class CorSexHusbWife
 
   Private Sub ReadGedBase() ' Zeilen Zählen, Anz. INDI und FAM 
     iCntGed = 0 : WriteTss("") : oFiR = Base.FileOpen4Read(sGedFiNaO, boUtf8RW)
-    sTxt = oFiR.ReadLine : iCntGed = 1
+    sTxt = oFiR.ReadLine : iCntGed = 0
     While Not sTxt Is Nothing
       sTxt = sTxt.TrimStart
       iCntGed += 1
@@ -846,6 +850,7 @@ Public Class CorSexHusbWife
     Do
       boRepeat = False
       Try
+        If File.Exists(sGedFiNaN) Then File.Delete(sGedFiNaN)
         oFiW = Base.FileOpen4Write(sGedFiNaN, boUtf8RW)
 
         iCntGedN = 0
