@@ -117,7 +117,7 @@ Partial Public Class OFB_Base
   Public Sub GetHeadData(sFile As String, ByRef bCharset As Byte, ByRef sCharSet As String, ByRef sSourSys As String)
     Dim sTxt As String
     bCharset = 9 : sCharSet = "" : sSourSys = ""
-    Using oFiR As New StreamReader(sFile, Encoding.Default)
+    Using oFiR As StreamReader = FileOpen4Read(sFile, False)
       sTxt = oFiR.ReadLine : sTxt = oFiR.ReadLine
       While sTxt IsNot Nothing AndAlso Not sTxt.TrimStart.StartsWith("0")
         sTxt = sTxt.Trim
@@ -139,7 +139,7 @@ Partial Public Class OFB_Base
 
   Public Function GetLinesOfFile(sFile As String) As Long
     Dim iCnt As Long = 0
-    Using oFiR As New StreamReader(sFile, Encoding.Default)
+    Using oFiR As StreamReader = FileOpen4Read(sFile, False)
       While oFiR.ReadLine IsNot Nothing : iCnt += 1 : End While
     End Using
     Return iCnt
