@@ -15,4 +15,5 @@ if [ -z "$DISPLAY" ]; then
   sleep 2
 fi
 RUNNER="$(dotnet nuget locals global-packages -l | sed 's/^global-packages: //')xunit.runner.console/2.9.3/tools/net48/xunit.console.exe"
-MONO_IOMAP=all mono "$RUNNER" tests/bin/Debug/net48/Tests.dll
+# Under Mono, Encoding.Default is ASCII without a UTF-8 locale (see README).
+LC_ALL=C.UTF-8 MONO_IOMAP=all mono "$RUNNER" tests/bin/Debug/net48/Tests.dll

@@ -162,10 +162,9 @@ Public Class CorSexHusbWife
 
   Private Sub GetFileNames()
     txtGedDatei.Text = Base.BuildShortPath(sGedFiNaO, txtGedDatei.Width, txtGedDatei.Font)
-    ' String.Replace is case-sensitive. The source path must contain ".ged" in lowercase or the
-    ' result name equals the source name. Example: "c:\x\tree.ged" gives "c:\x\tree_shw.ged" and
-    ' log "c:\x\tree.ged_shw.log".
-    sGedFiNaN = sGedFiNaO.Replace(".ged", "_shw.ged")
+    ' The extension, in whatever case, is replaced by "_shw.ged". Example: "c:\x\tree.ged" gives
+    ' "c:\x\tree_shw.ged" and log "c:\x\tree.ged_shw.log"; "c:\x\TREE.GED" gives "c:\x\TREE_shw.ged".
+    sGedFiNaN = Path.ChangeExtension(sGedFiNaO, Nothing) + "_shw.ged"
     lblGedFileNew.Text = Base.BuildShortPath(sGedFiNaN, lblGedFileNew.Width, lblGedFileNew.Font)
     sFiLog = sGedFiNaO + "_shw.log"
   End Sub

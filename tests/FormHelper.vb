@@ -1,5 +1,6 @@
 Imports System.IO
 Imports System.Reflection
+Imports System.Threading
 Imports System.Windows.Forms
 
 <Assembly: Xunit.CollectionBehavior(DisableTestParallelization:=True)>
@@ -53,6 +54,24 @@ Public Module FormHelper
   Public Sub SetF(oForm As Object, sName As String, oValue As Object)
     oForm.GetType.GetField(sName, BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(oForm, oValue)
   End Sub
+
+  ''' <summary>A script that writes its arguments, then the content of its first file, to sOut.</summary>
+  Public Function NewRecorder(ByRef sOut As String) As String
+    Dim sDir As String = NewDir(), sScript As String = Path.Combine(sDir, "recorder.sh")
+    sOut = Path.Combine(sDir, "args.txt")
+    File.WriteAllText(sScript, "#!/bin/sh" + vbLf + "{ echo ""$@""; cat ""$1""; } > " + sOut + ".tmp && mv " + sOut + ".tmp " + sOut + vbLf)
+    Process.Start("chmod", "+x " + sScript).WaitForExit()
+    Return sScript
+  End Function
+
+  ''' <summary>The lines the recorder wrote, once it has run.</summary>
+  Public Function WaitRecord(sOut As String) As String()
+    For i = 1 To 100
+      If File.Exists(sOut) Then Exit For
+      Thread.Sleep(100)
+    Next
+    Return File.ReadAllLines(sOut)
+  End Function
 
   ''' <summary>The log as written so far; the open log is closed first, as Edit Log does.</summary>
   Public Function ReadLog(oForm As Object) As String

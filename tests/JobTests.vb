@@ -131,17 +131,49 @@ Public Class JobTests
 
   <Fact>
   Public Sub Edit_HandsGedFileToEditor()
-    Dim oForm = NewForm(), sDir As String = NewDir()
-    Dim sEditor As String = Path.Combine(sDir, "editor.sh"), sOut As String = Path.Combine(sDir, "args.txt")
-    File.WriteAllText(sEditor, "#!/bin/sh" + vbLf + "echo ""$@"" > " + sOut + ".tmp && mv " + sOut + ".tmp " + sOut + vbLf)
-    Process.Start("chmod", "+x " + sEditor).WaitForExit()
-    SetF(oForm, "sTxtGedEdit", sEditor)
+    Dim oForm = NewForm(), sOut As String = Nothing
+    SetF(oForm, "sTxtGedEdit", NewRecorder(sOut))
     Click(oForm, "CmdTxtGedEdit_Click")
-    For i = 1 To 100
-      If File.Exists(sOut) Then Exit For
-      Thread.Sleep(100)
-    Next
-    Assert.Equal(GetF(oForm, "sGedFiNaO"), File.ReadAllText(sOut).Trim)
+    Assert.Equal(GetF(oForm, "sGedFiNaO"), WaitRecord(sOut)(0))
+  End Sub
+
+  <Fact>
+  Public Sub EditLog_HandsLogWithLinesSoFarToEditor()
+    Dim oForm = NewForm(), sOut As String = Nothing
+    SetF(oForm, "sLogTxtEdit", NewRecorder(sOut))
+    Click(oForm, "CmdStart_Click") : Click(oForm, "CmdHW_Click") : Click(oForm, "CmdEditLog_Click")
+    Dim aRec() As String = WaitRecord(sOut)
+    Assert.Equal(GetF(oForm, "sFiLog"), aRec(0))
+    Assert.StartsWith("FAM @F1@ -> ""HUSB <> WIFE"": H @I1@ + W @I2@", aRec.Last)
+  End Sub
+
+  <Fact>
+  Public Sub WinMerge_RefusedBeforeSaveThenGetsSourceAndResult()
+    Dim oForm = NewForm(), sOut As String = Nothing
+    SetF(oForm, "sWinMergePath", NewRecorder(sOut))
+    Click(oForm, "CmdWinMerge_Click")
+    Assert.Equal(" At least 1 of both ged-files missing", oForm.tssLabel.Text)
+    Click(oForm, "CmdStart_Click") : Click(oForm, "CmdSave_Click") : Click(oForm, "CmdWinMerge_Click")
+    Assert.Equal(GetF(oForm, "sGedFiNaO") + " " + GetF(oForm, "sGedFiNaN"), WaitRecord(sOut)(0))
+  End Sub
+
+  <Fact>
+  Public Sub Open_TakesChosenUpperCaseFileAndKeepsIt()
+    Dim oForm = NewForm(), sFile As String = Path.Combine(NewDir(), "TREE.GED")
+    File.WriteAllText(sFile, sTree.Replace("|", vbCrLf) + vbCrLf)
+    SetF(oForm, "sGedFiNaO", sFile)
+    Dim oTimer As New Windows.Forms.Timer With {.Interval = 200}
+    AddHandler oTimer.Tick, Sub()
+                              Dim oDialog = Windows.Forms.Application.OpenForms(Windows.Forms.Application.OpenForms.Count - 1)
+                              If oDialog IsNot oForm Then oTimer.Stop() : oDialog.AcceptButton.PerformClick()
+                            End Sub
+    oTimer.Start()
+    Click(oForm, "CmdGedLade_Click")
+    Assert.Equal(sFile, GetF(oForm, "sGedFiNaO"))
+    Click(oForm, "CmdStart_Click") : Click(oForm, "CmdSave_Click")
+    Assert.True(File.Exists(sFile))
+    Assert.Equal(Path.Combine(Path.GetDirectoryName(sFile), "TREE_shw.ged"), GetF(oForm, "sGedFiNaN"))
+    Assert.True(File.Exists(GetF(oForm, "sGedFiNaN")))
   End Sub
 
 End Class
