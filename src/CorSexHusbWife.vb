@@ -700,7 +700,7 @@ Public Class CorSexHusbWife
 
   Private Sub ReadGedBase() ' Zeilen Zählen, Anz. INDI und FAM 
     iCntGed = 0 : WriteTss("") : oFiR = Base.FileOpen4Read(sGedFiNaO, boUtf8RW)
-    sTxt = oFiR.ReadLine : iCntGed = 0
+    sTxt = oFiR.ReadLine
     While Not sTxt Is Nothing
       sTxt = sTxt.TrimStart
       iCntGed += 1

@@ -160,7 +160,7 @@ Public Class JobTests
   <Fact>
   Public Sub Open_TakesChosenUpperCaseFileAndKeepsIt()
     Dim oForm = NewForm(), sFile As String = Path.Combine(NewDir(), "TREE.GED")
-    File.WriteAllText(sFile, sTree.Replace("|", vbCrLf) + vbCrLf)
+    File.Copy(GetF(oForm, "sGedFiNaO"), sFile)
     SetF(oForm, "sGedFiNaO", sFile)
     Dim oTimer As New Windows.Forms.Timer With {.Interval = 200}
     AddHandler oTimer.Tick, Sub()
