@@ -380,6 +380,8 @@ Public Class CorSexHusbWife
     lblTotalFound.Text = lMs(37) + iAnzFind.ToString
     lblStillOpen.Text = lMs(38) + aFamErr.Count.ToString
     iAnzLiBo = 0 : lstFinding.Items.Clear()
+    ' With the queue empty no change is offered; otherwise each button is set below.
+    cmdModH.Enabled = False : cmdModW.Enabled = False : cmdHW.Enabled = False
     If aFamErr.Count > 0 Then
       Dim boOk As Boolean = True
       ' Only the first queued family is shown; NextDiscr removes it from the queue.
@@ -502,7 +504,8 @@ Public Class CorSexHusbWife
       If sNewSe <> "" Then
         ' Edits the cached record text that WriteGedNew writes out. sDaI(1) is updated with it so
         ' FillLiBoErr sees the new state.
-        sTxt = sTxt.Replace("SEX " + sOldSe, "SEX " + sNewSe)
+        ' The first SEX line, in whatever case, is replaced; a record without one gets it added.
+        sTxt = New System.Text.RegularExpressions.Regex("¤1 SEX[^¤]*|$").Replace(sTxt, "¤1 SEX " + sNewSe, 1)
         oFiLog.WriteLine(lstFinding.Items(0) & " -> """ & cmdModH.Text & """ @" & sDaI(0, iPInd) _
           & "@: " & sOldSe & " -> " & sNewSe & "  [ " & sDaI(2, iPInd) & " ]")
         aIndi(iPInd) = sTxt : sDaI(1, iPInd) = sNewSe ' Daten zuweisen
@@ -525,7 +528,8 @@ Public Class CorSexHusbWife
     If iPInd > -1 Then
       sTxt = aIndi(iPInd) : Dim sOldSe As String = sDaI(1, iPInd), sNewSe As String = sDaI(3, iPInd)
       If sNewSe <> "" Then
-        sTxt = sTxt.Replace("SEX " + sOldSe, "SEX " + sNewSe)
+        ' The first SEX line, in whatever case, is replaced; a record without one gets it added.
+        sTxt = New System.Text.RegularExpressions.Regex("¤1 SEX[^¤]*|$").Replace(sTxt, "¤1 SEX " + sNewSe, 1)
         oFiLog.WriteLine(lstFinding.Items(0) & " -> """ & cmdModW.Text & """ @" & sDaI(0, iPInd) _
           & "@: " & sOldSe & " -> " & sNewSe & "  [ " & sDaI(2, iPInd) & " ]")
         aIndi(iPInd) = sTxt : sDaI(1, iPInd) = sNewSe ' Daten zuweisen
@@ -799,7 +803,7 @@ Public Class CorSexHusbWife
           ElseIf aBuff(iIdx).ToString.StartsWith("1 WIFE") Then
             iTmp = aBuff(iIdx).ToString.Trim
             If iTmp.Length > 7 AndAlso sDaF(2, iLast) = "" Then
-              sDaF(2, iLast) = iTmp.Substring(7).ToUpper : iData += 1
+              sDaF(2, iLast) = iTmp.Substring(7).Trim : iData += 1
             End If
           End If
           If iData = 2 Then Exit While

@@ -31,6 +31,9 @@ Public Class JobTests
     Assert.Contains("1 SEX M", GetF(oForm, "aIndi")(4))
     Assert.True(oForm.lblOk.Visible)
     Assert.Contains("FAM @F3@ -> ""Change SEX of HUSB"" @I5@: F -> M  [ Eva /E/ ]", ReadLog(oForm))
+    oForm = NewForm("0 HEAD|1 CHAR UTF-8|0 @I1@ INDI|1 SEX f|0 @F1@ FAM|1 HUSB @I1@|0 TRLR")
+    Click(oForm, "CmdStart_Click") : Click(oForm, "CmdModH_Click")
+    Assert.Equal("0 @I1@ INDI¤1 SEX M", GetF(oForm, "aIndi")(0))
   End Sub
 
   <Fact>
@@ -42,6 +45,9 @@ Public Class JobTests
     Assert.Contains("1 SEX F", GetF(oForm, "aIndi")(3))
     Assert.True(oForm.lblOk.Visible)
     Assert.Contains("FAM @F2@ -> ""Change SEX of WIFE"" @I4@: M -> F  [ Dirk /D/ ]", ReadLog(oForm))
+    oForm = NewForm("0 HEAD|1 CHAR UTF-8|0 @I1@ INDI|1 NAME Bo /B/|0 @F1@ FAM|1 WIFE @I1@|0 TRLR")
+    Click(oForm, "CmdStart_Click") : Click(oForm, "CmdModW_Click")
+    Assert.Equal("0 @I1@ INDI¤1 NAME Bo /B/¤1 SEX F", GetF(oForm, "aIndi")(0))
   End Sub
 
   <Fact>
@@ -56,6 +62,9 @@ Public Class JobTests
     Assert.Equal("0 @F4@ FAM¤1 HUSB @I6@", GetF(oForm, "aFam")(3))
     Assert.Equal("HUSB @I6@  = SEX ""M"" [ Fritz /F/ ]", oForm.lstFinding.Items(1))
     Assert.Contains("FAM @F4@ -> ""HUSB <> WIFE"" WIFE @I6@ -> HUSB @I6@  [ Fritz /F/ ]", ReadLog(oForm))
+    oForm = NewForm("0 HEAD|1 CHAR UTF-8|0 @i1@ INDI|1 SEX F|0 @i2@ INDI|1 SEX M|0 @f1@ FAM|1 HUSB @i1@|1 WIFE @i2@|0 TRLR")
+    Click(oForm, "CmdStart_Click") : Click(oForm, "CmdHW_Click")
+    Assert.Equal("0 @f1@ FAM¤1 HUSB @i2@¤1 WIFE @i1@", GetF(oForm, "aFam")(0))
   End Sub
 
   <Fact>
@@ -68,6 +77,9 @@ Public Class JobTests
     Click(oForm, "CmdModW_Click")
     Assert.Equal("FAM @F3@", oForm.lstFinding.Items(0))
     Assert.Equal("Still open: 2", oForm.lblStillOpen.Text)
+    Click(oForm, "CmdNext_Click") : Click(oForm, "CmdNext_Click")
+    Assert.Equal(0, oForm.lstFinding.Items.Count)
+    Assert.False(oForm.cmdModH.Enabled Or oForm.cmdModW.Enabled Or oForm.cmdHW.Enabled)
   End Sub
 
   <Fact>
