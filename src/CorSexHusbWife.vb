@@ -577,8 +577,8 @@ Public Class CorSexHusbWife
       While Not sTxt Is Nothing
         ' Leading blanks are removed before the level check and are not written back.
         sTxt = sTxt.TrimStart : iCntGed += 1
-        ' DoEvents every 100 lines keeps the form responsive while pnlConv stays disabled.
-        If iCntGed Mod 100 = 0 Then WriteTss(lMs(18) + lMs(20) + iCntGed.ToString("#,##0") + " (=> " + iCntGedO.ToString("#,##0") + ")") : prbMain.Value = iCntGed : Application.DoEvents()
+        ' DoEvents every iStep lines keeps the form responsive while pnlConv stays disabled.
+        If iCntGed Mod iStep = 0 Then WriteTss(lMs(18) + lMs(20) + iCntGed.ToString("#,##0") + " (=> " + iCntGedO.ToString("#,##0") + ")") : prbMain.Value = iCntGed : Application.DoEvents()
         If sTxt.Length > 0 Then
           ' Every nonblank line must be a single level digit, a space, then "@", "_" or an
           ' uppercase letter. The first other line stops reading, and the partial result file is
@@ -708,7 +708,7 @@ Public Class CorSexHusbWife
     While Not sTxt Is Nothing
       sTxt = sTxt.TrimStart
       iCntGed += 1
-      If iCntGed Mod 100 = 0 Then WriteTss(lMs(20) + iCntGed.ToString("#,##0") + " (=> " + iCntGedO.ToString("#,##0") + ")") : prbMain.Value = iCntGed : Application.DoEvents()
+      If iCntGed Mod iStep = 0 Then WriteTss(lMs(20) + iCntGed.ToString("#,##0") + " (=> " + iCntGedO.ToString("#,##0") + ")") : prbMain.Value = iCntGed : Application.DoEvents()
       If sTxt.StartsWith("0"c) Then
         sTxt = sTxt.Trim ' bei 0-Record type muß ab 1-Stelle stimmen
         ' Lines are trimmed, so the count relies on the record type being the last word of a
