@@ -591,7 +591,6 @@ Public Class CorSexHusbWife
           ' A level-0 line closes the buffered record, which is filed by the type of the previous
           ' level-0 line. Then the new type is taken and the buffer restarts with this line.
           If sTxt.StartsWith("0"c) Then ' treat old record
-            Dim sAkTgL = sTxt : Dim iPos As Integer = aBuff(0).indexof("@ ") ' get tag-length in local var
             Select Case cAkRty
               Case "I"c
                 ' Each record is kept as one string with its lines joined by "¤". WriteGedNew
@@ -613,7 +612,7 @@ Public Class CorSexHusbWife
                 aOthr.Add(Join(Base.ConvAL2SA(aBuff), "¤"))
             End Select
             ' Neu
-            cAkRty = FindRtyp(sAkTgL)
+            cAkRty = FindRtyp(sTxt)
             aBuff.Clear() : aBuff.Add(sTxt)
           Else ' Folge zeile füllen
             aBuff.Add(sTxt)   ' speichere Zeile in aBuff
@@ -727,8 +726,8 @@ Public Class CorSexHusbWife
   End Sub
 
   Private Sub PrepIndiFamRela()
-    Dim iInd, iIdx, iFnd As Integer
-    Dim aTemp As New ArrayList
+    Dim iInd, iFnd As Integer
+    Dim aTemp As ArrayList
     WriteTss(lMs(25))
     ' BinarySearch gives valid positions only if Base.PrepRecIdData leaves aTemp sorted. iIndi(0,
     ' pos) maps a sorted position back to the aIndi index.
