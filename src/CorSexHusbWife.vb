@@ -752,64 +752,59 @@ Public Class CorSexHusbWife
   Private Sub PrepIndiData()
     Dim i As Integer
     Dim iIdx As Integer = 0, iData As Byte = 0, sTmp As String
-    With sDaI
-
-      ' Must run right after aIndi.Add so that iLast is the record held in aBuff.
-      Dim iLast As Integer = aIndi.Count - 1
-      For i = 0 To bsDaI : sDaI(i, iLast) = "" : Next
-      While iIdx < aBuff.Count ' bis LastLine vorhanden
-        If iIdx = 0 Then
-          sDaI(0, iLast) = aIndiId(iLast).ToString.Trim(CChar("@"))
-        Else
-          If aBuff(iIdx).ToString.StartsWith("1 NAME") Then
-            sTmp = aBuff(iIdx).ToString.Trim
-            ' Only the first NAME and the first SEX line count. A "1 SEX" line without a value
-            ' leaves the sex empty. Example: "1 SEX m" gives "M".
-            If sTmp.Length > 7 AndAlso sDaI(2, iLast) = "" Then
-              sDaI(2, iLast) = sTmp.Substring(7).Trim : iData += 1
-            End If
-          ElseIf aBuff(iIdx).ToString.StartsWith("1 SEX") Then
-            sTmp = aBuff(iIdx).ToString.Trim
-            If sTmp.Length > 6 AndAlso sDaI(1, iLast) = "" Then
-              sDaI(1, iLast) = sTmp.Substring(6).Trim.ToUpper : iData += 1
-            End If
+    ' Must run right after aIndi.Add so that iLast is the record held in aBuff.
+    Dim iLast As Integer = aIndi.Count - 1
+    For i = 0 To bsDaI : sDaI(i, iLast) = "" : Next
+    While iIdx < aBuff.Count ' bis LastLine vorhanden
+      If iIdx = 0 Then
+        sDaI(0, iLast) = aIndiId(iLast).ToString.Trim("@"c)
+      Else
+        If aBuff(iIdx).ToString.StartsWith("1 NAME") Then
+          sTmp = aBuff(iIdx).ToString.Trim
+          ' Only the first NAME and the first SEX line count. A "1 SEX" line without a value
+          ' leaves the sex empty. Example: "1 SEX m" gives "M".
+          If sTmp.Length > 7 AndAlso sDaI(2, iLast) = "" Then
+            sDaI(2, iLast) = sTmp.Substring(7).Trim : iData += 1
           End If
-          If iData = 2 Then Exit While
+        ElseIf aBuff(iIdx).ToString.StartsWith("1 SEX") Then
+          sTmp = aBuff(iIdx).ToString.Trim
+          If sTmp.Length > 6 AndAlso sDaI(1, iLast) = "" Then
+            sDaI(1, iLast) = sTmp.Substring(6).Trim.ToUpper : iData += 1
+          End If
         End If
-        iIdx += 1
-      End While
-    End With
+        If iData = 2 Then Exit While
+      End If
+      iIdx += 1
+    End While
   End Sub
 
   Private Sub PrepFamData()
-    Dim i As Integer, iTmp As String
+    Dim i As Integer, sTmp As String
     Dim iIdx As Integer = 0, iData As Byte = 0
-    With sDaI
-      Dim iLast As Integer = aFam.Count - 1
-      For i = 0 To bsDaF : sDaF(i, iLast) = "" : Next
-      For i = 0 To biDaF : iDaF(i, iLast) = 0 : Next
-      While iIdx < aBuff.Count
-        If iIdx = 0 Then
-          ' Own position + 1, the same convention as the partner indexes.
-          iDaF(0, iLast) = iLast + 1
-          sDaF(0, iLast) = aFamId(iLast).ToString.Trim(CChar("@"))
-        Else
-          If aBuff(iIdx).ToString.StartsWith("1 HUSB") Then
-            iTmp = aBuff(iIdx).ToString.Trim
-            If iTmp.Length > 7 AndAlso sDaF(1, iLast) = "" Then
-              sDaF(1, iLast) = iTmp.Substring(7).Trim : iData += 1
-            End If
-          ElseIf aBuff(iIdx).ToString.StartsWith("1 WIFE") Then
-            iTmp = aBuff(iIdx).ToString.Trim
-            If iTmp.Length > 7 AndAlso sDaF(2, iLast) = "" Then
-              sDaF(2, iLast) = iTmp.Substring(7).Trim : iData += 1
-            End If
+    Dim iLast As Integer = aFam.Count - 1
+    For i = 0 To bsDaF : sDaF(i, iLast) = "" : Next
+    For i = 0 To biDaF : iDaF(i, iLast) = 0 : Next
+    While iIdx < aBuff.Count
+      If iIdx = 0 Then
+        ' Own position + 1, the same convention as the partner indexes.
+        iDaF(0, iLast) = iLast + 1
+        sDaF(0, iLast) = aFamId(iLast).ToString.Trim("@"c)
+      Else
+        If aBuff(iIdx).ToString.StartsWith("1 HUSB") Then
+          sTmp = aBuff(iIdx).ToString.Trim
+          If sTmp.Length > 7 AndAlso sDaF(1, iLast) = "" Then
+            sDaF(1, iLast) = sTmp.Substring(7).Trim : iData += 1
           End If
-          If iData = 2 Then Exit While
+        ElseIf aBuff(iIdx).ToString.StartsWith("1 WIFE") Then
+          sTmp = aBuff(iIdx).ToString.Trim
+          If sTmp.Length > 7 AndAlso sDaF(2, iLast) = "" Then
+            sDaF(2, iLast) = sTmp.Substring(7).Trim : iData += 1
+          End If
         End If
-        iIdx += 1
-      End While
-    End With
+        If iData = 2 Then Exit While
+      End If
+      iIdx += 1
+    End While
   End Sub
 
   Private Sub CheckSexFM()
