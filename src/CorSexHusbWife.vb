@@ -270,14 +270,14 @@ Public Class CorSexHusbWife
   End Sub
 
   Private Sub CmdFiNaUp_Click(sender As Object, e As EventArgs) Handles cmdFiNaUp.Click
-    Dim sFiNAn As String = sGedFiNaN
+    Dim sFiNaN As String = sGedFiNaN
     ' Only allowed after saving, since the next run reads the result file from disk.
     If boGedSaved Then
-      If File.Exists(sFiNAn) Then
+      If File.Exists(sFiNaN) Then
         WriteTss("")
         InitFormData()
         ' The saved result becomes the next input, so a second run writes "tree_shw_shw.ged".
-        sGedFiNaO = sFiNAn
+        sGedFiNaO = sFiNaN
         GetFileNames()
         txtGedDatei.BackColor = SystemColors.Control
       Else
@@ -375,7 +375,7 @@ Public Class CorSexHusbWife
   End Sub
 
   Private Sub FillLiBoErr()
-    Dim iFiNa, iInd As Integer, sCmni As String
+    Dim iPend, iInd As Integer, sCmni As String
     Dim iCntM As Byte = 0
     lblTotalFound.Text = lMs(37) + iAnzFind.ToString
     lblStillOpen.Text = lMs(38) + aFamErr.Count.ToString
@@ -385,11 +385,11 @@ Public Class CorSexHusbWife
     If aFamErr.Count > 0 Then
       Dim boOk As Boolean = True
       ' Only the first queued family is shown; NextDiscr removes it from the queue.
-      iFiNa = aFamErr(0)        ' Daten holen
+      iPend = aFamErr(0)        ' Daten holen
       ' Item 0 is the family. Items for HUSB and WIFE follow only for partners that resolved, so
       ' three items mean both partners are present.
-      lstFinding.Items.Add("FAM " & aFamId(iFiNa))
-      iInd = iDaF(1, iFiNa) - 1
+      lstFinding.Items.Add("FAM " & aFamId(iPend))
+      iInd = iDaF(1, iPend) - 1
       Dim boChg As Boolean = False
       If iInd > -1 Then         ' erster Index belegt ?
         boChg = False
@@ -397,19 +397,19 @@ Public Class CorSexHusbWife
         ' After a fix both are equal.
         If sDaI(3, iInd) <> "" AndAlso sDaI(3, iInd) <> sDaI(1, iInd) Then boChg = True
         sCmni = IIf(boChg, " <- """ + sDaI(3, iInd) + """", "")
-        lstFinding.Items.Add("HUSB " + sDaF(1, iFiNa) + "  = SEX """ + sDaI(1, iInd) + """" _
+        lstFinding.Items.Add("HUSB " + sDaF(1, iPend) + "  = SEX """ + sDaI(1, iInd) + """" _
              + sCmni + " [ " + sDaI(2, iInd) + " ]")
         ' boOk stays True only if the husband is recorded "F" and, below, the wife "M".
         boOk = boOk AndAlso sDaI(1, iInd) = "F" ' welchen Wert hat das Geschlecht
         If boChg Then iCntM += 1
       End If
       cmdModH.Enabled = boChg
-      iInd = iDaF(2, iFiNa) - 1 ' zweiter Index belegt ?
+      iInd = iDaF(2, iPend) - 1 ' zweiter Index belegt ?
       boChg = False
       If iInd > -1 Then
         If sDaI(3, iInd) <> "" AndAlso sDaI(3, iInd) <> sDaI(1, iInd) Then boChg = True
         sCmni = IIf(boChg, " <- """ + sDaI(3, iInd) + """", "")
-        lstFinding.Items.Add("WIFE " + sDaF(2, iFiNa) + "  = SEX """ + sDaI(1, iInd) + """" _
+        lstFinding.Items.Add("WIFE " + sDaF(2, iPend) + "  = SEX """ + sDaI(1, iInd) + """" _
              + sCmni + " [ " + sDaI(2, iInd) + " ]")
         boOk = boOk AndAlso sDaI(1, iInd) = "M" ' welchen Wert hat das Geschlecht
         If boChg Then iCntM += 1
@@ -447,7 +447,7 @@ Public Class CorSexHusbWife
       sTxt = sTxt.Replace("WIFE " + sDatOldw, "WIFE " + sDatOldh)
       oFiLog.WriteLine(lstFinding.Items(0) & " -> """ & cmdHW.Text & """: H " _
       & sDatOldh & " + W " & sDatOldw & " -> H " & sDatOldw & " + W " & sDatOldh & "  [ " _
-      & sDaI(2, CInt(iDaF(2, iPend) - 1)) & " ] + [ " & sDaI(2, CInt(iDaF(1, iPend) - 1)) & " ]")
+      & sDaI(2, iDaF(2, iPend) - 1) & " ] + [ " & sDaI(2, iDaF(1, iPend) - 1) & " ]")
       aFam(iPend) = sTxt
       sDaF(1, iPend) = sDatOldw : sDaF(2, iPend) = sDatOldh ' zuweisung alte ART
       ' Tausch ArrayNR
@@ -456,20 +456,20 @@ Public Class CorSexHusbWife
       iDaF(2, iPend) = iInd
       ' After the swap each partner's expected sex is set to the recorded one, so neither stays
       ' pending.
-      iInd = CInt(iDaF(1, iPend) - 1) : sDaI(3, iInd) = sDaI(1, iInd)
-      iInd = CInt(iDaF(2, iPend) - 1) : sDaI(3, iInd) = sDaI(1, iInd)
+      iInd = iDaF(1, iPend) - 1 : sDaI(3, iInd) = sDaI(1, iInd)
+      iInd = iDaF(2, iPend) - 1 : sDaI(3, iInd) = sDaI(1, iInd)
     Else
       ' With one partner only, the tag of that line is renamed.
       If sDatOldh = "" Then
         sTxt = sTxt.Replace(" WIFE ", " HUSB ")
         oFiLog.WriteLine(lstFinding.Items(0) & " -> """ & cmdHW.Text & """ " & _
             "WIFE " & sDatOldw & " -> HUSB " & sDatOldw & "  [ " _
-            & sDaI(2, CInt(iDaF(2, iPend) - 1)) & " ]")
+            & sDaI(2, iDaF(2, iPend) - 1) & " ]")
       Else
         sTxt = sTxt.Replace(" HUSB ", " WIFE ")
         oFiLog.WriteLine(lstFinding.Items(0) & " -> """ & cmdHW.Text & """ " & _
             "HUSB " & sDatOldh & " -> WIFE " & sDatOldh & "  [ " _
-            & sDaI(2, CInt(iDaF(1, iPend) - 1)) & " ]")
+            & sDaI(2, iDaF(1, iPend) - 1) & " ]")
       End If
 
       aFam(iPend) = sTxt
@@ -480,8 +480,8 @@ Public Class CorSexHusbWife
       iInd = iDaF(1, iPend)
       iDaF(1, iPend) = iDaF(2, iPend)
       iDaF(2, iPend) = iInd
-      iInd = CInt(iDaF(1, iPend) - 1) : If iInd > -1 Then sDaI(3, iInd) = sDaI(1, iInd)
-      iInd = CInt(iDaF(2, iPend) - 1) : If iInd > -1 Then sDaI(3, iInd) = sDaI(1, iInd)
+      iInd = iDaF(1, iPend) - 1 : If iInd > -1 Then sDaI(3, iInd) = sDaI(1, iInd)
+      iInd = iDaF(2, iPend) - 1 : If iInd > -1 Then sDaI(3, iInd) = sDaI(1, iInd)
     End If
     FillLiBoErr()
     boGedSaved = False : cmdSave.ForeColor = Color.DarkOrange
@@ -494,9 +494,7 @@ Public Class CorSexHusbWife
   End Sub
 
   Private Sub ChangeSex4Husb()
-    Dim iPend As Integer = aFamErr(0), iPInd As Integer
-    iPend = iDaF(1, iPend)
-    iPInd = iPend - 1
+    Dim iPend As Integer = aFamErr(0), iPInd As Integer = iDaF(1, iPend) - 1
     If iPInd > -1 Then
       sTxt = aIndi(iPInd) : Dim sOldSe As String = sDaI(1, iPInd), sNewSe As String = sDaI(3, iPInd)
       ' An empty expected sex means CheckSexFM never flagged this person, so there is nothing to
@@ -522,9 +520,7 @@ Public Class CorSexHusbWife
   End Sub
 
   Private Sub ChangeSex4Wife()
-    Dim iPend As Integer = aFamErr(0), iPInd As Integer
-    iPend = iDaF(2, iPend)
-    iPInd = iPend - 1
+    Dim iPend As Integer = aFamErr(0), iPInd As Integer = iDaF(2, iPend) - 1
     If iPInd > -1 Then
       sTxt = aIndi(iPInd) : Dim sOldSe As String = sDaI(1, iPInd), sNewSe As String = sDaI(3, iPInd)
       If sNewSe <> "" Then
@@ -736,7 +732,7 @@ Public Class CorSexHusbWife
     For i = 0 To iAnzF - 1
       If i Mod 50 = 0 Then prbMain.Value = i : Application.DoEvents()
       ' für 1 FAM. alle Betreffs durchlauffen
-      For j = 1 To 2
+      For j = 1 To biDaF
         If sDaF(j, i).Length > 0 Then
           iFnd = aTemp.BinarySearch(sDaF(j, i)) ' Ablageindex in der sortierten Liste
           If iFnd > -1 Then iInd = iIndi(0, iFnd) Else iInd = -1 ' eigentlicher Datensatz-Index
